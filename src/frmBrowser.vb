@@ -1,0 +1,49 @@
+Imports System
+Imports System.Runtime.InteropServices
+Imports System.Windows.Forms
+
+Public Class frmBrowser
+
+
+    Private Sub FrmBrowser_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        'ウィンドウサイズ・位置記憶
+        PutIni("blog", "PrevHeight", Me.Height, frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
+        PutIni("blog", "PrevWidth", Me.Width, frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
+        PutIni("blog", "PrevTop", Me.Top, frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
+        PutIni("blog", "PrevLeft", Me.Left, frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
+    End Sub
+
+    Private Sub FrmBrowser_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        'ウィンドウサイズ・位置復元
+        Me.Height = GetIni("blog", "PrevHeight", "483", frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
+        Me.Width = GetIni("blog", "PrevWidth", "693", frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
+        Me.Top = GetIni("blog", "PrevTop", "30", frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
+        Me.Left = GetIni("blog", "PrevLeft", "30", frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
+    End Sub
+
+    Public Sub UrlGet(ByVal UrlString As String)
+        WBBPreview.Navigate(System.IO.Path.GetFullPath(UrlString))
+    End Sub
+    Public Function GetIni(ByVal ApName As String, ByVal KeyName As String, ByVal Defaults As String, ByVal Filename As String) As String
+        '初期設定読み込み
+        Dim tmp As String, Temp As String, Cnt As Integer
+        Temp = Space(255) '255文字分のスペースを返す
+        Cnt = GetPrivateProfileString(ApName, KeyName, Defaults, Temp, Len(Temp), Filename)
+        tmp = Strings.Left(Temp, InStr(Temp, Chr(0)) - 1)
+        GetIni = tmp
+    End Function
+    Public Sub PutIni(ByVal ApName As String, ByVal KeyName As String, ByVal Param As String, ByVal Filename As String)
+        WritePrivateProfileString(ApName, KeyName, Param, Filename)
+    End Sub
+
+    Declare Function WritePrivateProfileString Lib "KERNEL32.DLL" Alias "WritePrivateProfileStringA" (ByVal lpAppName As String, _
+                                                                                                      ByVal lpKeyName As String, _
+                                                                                                      ByVal lpString As String, _
+                                                                                                      ByVal lpFileName As String) As Integer
+    Declare Function GetPrivateProfileString Lib "KERNEL32.DLL" Alias "GetPrivateProfileStringA" (ByVal lpAppName As String, _
+                                                                                                  ByVal lpKeyName As String, _
+                                                                                                  ByVal lpDefault As String, _
+                                                                                                  ByVal lpReturnedString As String, _
+                                                                                                  ByVal nSize As Integer, _
+                                                                                                  ByVal lpFileName As String) As Integer
+End Class
