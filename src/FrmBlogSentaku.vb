@@ -184,14 +184,4 @@ Public Class FrmBlogSentaku
         WritePrivateProfileString(ApName, KeyName, Param, Filename)
     End Sub
 
-    Declare Function WritePrivateProfileString Lib "KERNEL32.DLL" Alias "WritePrivateProfileStringA" (ByVal lpAppName As String, _
-                                                                                                      ByVal lpKeyName As String, _
-                                                                                                      ByVal lpString As String, _
-                                                                                                      ByVal lpFileName As String) As Integer
-    Declare Function GetPrivateProfileString Lib "KERNEL32.DLL" Alias "GetPrivateProfileStringA" (ByVal lpAppName As String, _
-                                                                                                  ByVal lpKeyName As String, _
-                                                                                                  ByVal lpDefault As String, _
-                                                                                                  ByVal lpReturnedString As String, _
-                                                                                                  ByVal nSize As Integer, _
-                                                                                                  ByVal lpFileName As String) As Integer
 End Class

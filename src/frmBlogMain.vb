@@ -32,24 +32,7 @@ Public Class frmBlogMain
     ''' Maps a display name to a snippet, where "test" marks the spot for the selected text.
     ''' </summary>
     Private HtmlTagItems As New Collections.Specialized.NameValueCollection
-    ''' <summary>
-    ''' ANSI variants, so strings are converted through the system code page.
-    ''' </summary>
-    Declare Function WritePrivateProfileString _
-   Lib "KERNEL32.DLL" Alias "WritePrivateProfileStringA" _
-   (ByVal lpAppName As String, _
-    ByVal lpKeyName As String, _
-    ByVal lpString As String, _
-    ByVal lpFileName As String) As Integer
 
-    Declare Function GetPrivateProfileString _
-   Lib "KERNEL32.DLL" Alias "GetPrivateProfileStringA" _
-   (ByVal lpAppName As String, _
-    ByVal lpKeyName As String, _
-    ByVal lpDefault As String, _
-    ByVal lpReturnedString As String, _
-    ByVal nSize As Integer, _
-    ByVal lpFileName As String) As Integer
 
     ''' <summary>
     ''' Shared, so all instances use one preview window.
