@@ -489,7 +489,7 @@ Public Class frmTemplate
         Call TempEnabledSet()
     End Sub
 
-    Private Sub TxtHonbun_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TxtHonbun_TextChanged(sender As Object, e As EventArgs) Handles txtHonbun.TextChanged
 
         Call BlgPreview()
         Call TempEnabledSet()
