@@ -2,13 +2,12 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Answers the program's modal windows while it waits on them: message boxes are closed with
-''' Reply and their "title: text" kept in Messages; other windows are handed to the handler queued
+''' Yes (OK) and their "title: text" kept in Messages; other windows are handed to the handler queued
 ''' for their Name by OnShown, which runs from the window's own message loop, so that the windows
 ''' it opens in turn are answered too.
 ''' </summary>
 Public Module Dialogs
     Public ReadOnly Messages As New List(Of String)
-    Public Reply As DialogResult = DialogResult.Yes
     ''' <summary>The first exception thrown by a handler.</summary>
     Public Failure As Exception
     Private ReadOnly handlers As New Dictionary(Of String, Queue(Of Action(Of Form)))
@@ -36,13 +35,13 @@ Public Module Dialogs
             If name = "MessageBoxForm" Then
                 seen.Add(f)
                 Messages.Add(f.Text & ": " & CStr(Field(f, "msgbox_text")))
-                f.DialogResult = Reply
-            ElseIf handlers.ContainsKey(f.Name) AndAlso handlers(f.Name).Count > 0 Then
+                f.DialogResult = DialogResult.Yes
+                Continue For
+            End If
+            Dim key As String = If(name = "DialogForm", "FileDialog", f.Name)
+            If handlers.ContainsKey(key) AndAlso handlers(key).Count > 0 Then
                 seen.Add(f)
-                Answer(f, handlers(f.Name).Dequeue())
-            ElseIf name = "DialogForm" AndAlso handlers.ContainsKey("FileDialog") AndAlso handlers("FileDialog").Count > 0 Then
-                seen.Add(f)
-                Answer(f, handlers("FileDialog").Dequeue())
+                Answer(f, handlers(key).Dequeue())
             End If
         Next
     End Sub
@@ -80,10 +79,5 @@ Public Module Dialogs
     ''' <summary>A control of the form by name.</summary>
     Public Function Ctl(Of T As Control)(form As Form, name As String) As T
         Return CType(form.Controls.Find(name, True)(0), T)
-    End Function
-
-    ''' <summary>Calls a method of the form that the program keeps private.</summary>
-    Public Function Invoke(target As Object, name As String, ParamArray args As Object()) As Object
-        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
 End Module
