@@ -2,7 +2,7 @@ Imports System.Collections.Specialized
 Imports System.IO
 Imports System.Text
 
-''' <summary>＠dream から渡されるデータファイルの読み込み</summary>
+''' <summary>ホストプログラムから渡されるデータファイルの読み込み</summary>
 Public Class ClsDataCreate
     ''' <summary>1行に「キー=値」。最初の「=」で分ける</summary>
     Public Shared Function StartUp(path As String) As NameValueCollection
