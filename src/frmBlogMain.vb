@@ -33,7 +33,6 @@ Public Class frmBlogMain
     ''' </summary>
     Private HtmlTagItems As New Collections.Specialized.NameValueCollection
 
-
     ''' <summary>
     ''' Shared, so all instances use one preview window.
     ''' </summary>
