@@ -68,7 +68,7 @@ Public Class frmEditBox
 
     Private Sub BtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         '入力内容を引き渡す
-        _textInput = txtInput.Text
+        _textInput = Trim(txtInput.Text)
         Close()
     End Sub
 
@@ -116,7 +116,7 @@ Public Class frmEditBox
                 ' cannot be confirmed by keyboard either.
                 If (btnOK.Enabled) Then
                     '入力内容を引き渡す
-                    _textInput = txtInput.Text
+                    _textInput = Trim(txtInput.Text)
                     Close()
                 End If
             End If
@@ -136,9 +136,10 @@ Public Class frmEditBox
 
     Private Sub TxtInput_TextChanged(sender As Object, e As EventArgs) Handles txtInput.TextChanged
         Try
-            ' Writing the trimmed text back can run this handler again. A second Trim changes
-            ' nothing, so it stops there. Leading and trailing spaces never stay in the box.
-            txtInput.Text = Trim(txtInput.Text)
+            ' Writing the trimmed text back can run this handler again. A second LTrim changes
+            ' nothing, so it stops there. Leading spaces never stay in the box; trailing ones stay
+            ' while typing, so that a space can separate words, and are trimmed when handed on.
+            txtInput.Text = LTrim(txtInput.Text)
 
             'BanStrリストに文字がない場合
             If _banStr.Count < 1 Then
@@ -153,7 +154,7 @@ Public Class frmEditBox
             '一致した場合
             For count As Integer = 0 To _banStr.Count - 1
                 ' Only a whole-text match against a banned string blocks OK and shows the warning.
-                If (txtInput.Text = _banStr(count)) Then
+                If (Trim(txtInput.Text) = _banStr(count)) Then
                     btnOK.Enabled = False
                     lblWarning.Visible = True
                     Exit Sub

@@ -10,11 +10,13 @@ Public Module Scenarios
         Ctl(Of Button)(form, name).PerformClick()
     End Sub
 
-    ''' <summary>Answers the next name entry box with name.</summary>
+    ''' <summary>Answers the next name entry box with name, typed a key at a time.</summary>
     Private Sub EnterName(name As String)
         Dialogs.OnShown("frmEditBox",
             Sub(e)
-                Ctl(Of TextBox)(e, "txtInput").Text = name
+                For Each key As Char In name
+                    Ctl(Of TextBox)(e, "txtInput").SelectedText = key
+                Next
                 Click(e, "btnOK")
             End Sub)
     End Sub
@@ -50,14 +52,14 @@ Public Module Scenarios
                 Assert.Equal({"共有"}, Items(list))
                 Dialogs.OnShown("frmEditBox",
                     Sub(e)
-                        Ctl(Of TextBox)(e, "txtInput").Text = "共有"
+                        Ctl(Of TextBox)(e, "txtInput").Text = "共有 "
                         Assert.False(Ctl(Of Button)(e, "btnOK").Enabled)
                         Click(e, "btnCancel")
                     End Sub)
                 Click(f, "btnNew")
-                EnterName("prof1")
+                EnterName("prof 1")
                 Click(f, "btnNew")
-                Assert.Equal("prof1", list.SelectedItem)
+                Assert.Equal("prof 1", list.SelectedItem)
                 Ctl(Of TextBox)(f, "txtSettingName").Text = "prof2"
                 Ctl(Of ComboBox)(f, "cmbRight").Text = "自分のみ"
                 Click(f, "btnSetName")
