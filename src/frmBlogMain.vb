@@ -530,7 +530,7 @@ Public Class frmBlogMain
             For ndaCnt As Integer = 0 To CInt(result.Length - 1)
                 retList(ndaCnt).blogName = blogName
                 ' Members are matched by name, not by position.
-                For ndaCat As Integer = 0 To CInt(result(0).keys.count - 1)
+                For ndaCat As Integer = 0 To CInt(result(ndaCnt).keys.count - 1)
                     If result(ndaCnt).keys(ndaCat) = "dateCreated" Then
                         retList(ndaCnt).blogDate = result(ndaCnt).Values(ndaCat)
                     ElseIf result(ndaCnt).keys(ndaCat) = "title" Then

@@ -202,7 +202,8 @@ Module Program
         s("postid") = p.Id.ToString()
         s("dateCreated") = p.DateCreated
         s("title") = p.Title
-        s("description") = p.Description
+        ' A post with an empty body comes back without a description member, as some services send it.
+        If p.Description <> "" Then s("description") = p.Description
         s("link") = p.Link
         Return s
     End Function

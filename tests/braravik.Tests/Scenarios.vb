@@ -200,6 +200,8 @@ Public Module Scenarios
             Ctl(Of TextBox)(main, "txtDai").Text = title
             Click(main, "btnSend")
             Threading.Thread.Sleep(1100)
+            ' The newer post has a body, the older one none, and so one member fewer.
+            Ctl(Of TextBox)(main, "txtHonbun").Text = "本文"
         Next
         Click(main, "btnEdit")
         Assert.Equal(second, titles()(0))
