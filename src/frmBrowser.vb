@@ -7,6 +7,8 @@ Public Class frmBrowser
 
     Private Sub FrmBrowser_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         'ウィンドウサイズ・位置記憶
+        ' A minimized window's place and size are not its own, so the last saved ones stay.
+        If Me.WindowState = FormWindowState.Minimized Then Exit Sub
         PutIni("blog", "PrevHeight", Me.Height, frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
         PutIni("blog", "PrevWidth", Me.Width, frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
         PutIni("blog", "PrevTop", Me.Top, frmBlogMain.DirName & Environment.MachineName & "-" & Environment.UserName & "sns.ini")
