@@ -129,7 +129,8 @@ Public Class frmBlogMain
         If path = oldPath Then
             Exit Sub
         End If
-        If Directory.Exists(oldPath + "B_SNS") Then
+        ' Only a folder holding one of the two files is merged and then removed.
+        If Directory.Exists(oldPath + "B_SNS") And (File.Exists(oldPath + "B_SNS\BlogSettings.xml") Or File.Exists(oldPath + "B_SNS\snsTemplate.xml")) Then
             If File.Exists(oldPath + "B_SNS\BlogSettings.xml") Then
                 '認証設定書き込み
                 MergeSettings(oldPath + "B_SNS\BlogSettings.xml", path + "B_SNS\BlogSettings.xml", True)
@@ -199,7 +200,9 @@ Public Class frmBlogMain
                 File.Delete(cPath)
             End If
         Catch ex As Exception
-
+            MsgBox("エラーが発生しました。" + vbCrLf _
+                       + ex.Message, vbExclamation + vbOKOnly, "エラー")
+            ErrLog(DirName, ex.StackTrace)
         Finally
             If Not newBLG Is Nothing Then newBLG = Nothing
             If Not xmlBLG Is Nothing Then xmlBLG = Nothing
@@ -254,7 +257,9 @@ Public Class frmBlogMain
                 File.Delete(cPath)
             End If
         Catch ex As Exception
-
+            MsgBox("エラーが発生しました。" + vbCrLf _
+                       + ex.Message, vbExclamation + vbOKOnly, "エラー")
+            ErrLog(DirName, ex.StackTrace)
         Finally
             If Not newTemp Is Nothing Then newTemp = Nothing
             If Not xmlTemp Is Nothing Then xmlTemp = Nothing
