@@ -470,7 +470,9 @@ Public Class frmBlogMain
                                     ' sorted until the loop ends.
                                     DGVBlogData.Rows.Add()
                                     DGVBlogData.Rows(gCnt).Cells(0).Value = sBlgLst(gLstCnt).blogName
-                                    DGVBlogData.Rows(gCnt).Cells(1).Value = sBlgLst(gLstCnt).blogDate
+                                    DGVBlogData.Rows(gCnt).Cells(1).ValueType = GetType(Date)
+                                    DGVBlogData.Rows(gCnt).Cells(1).Style.Format = "G"
+                                    DGVBlogData.Rows(gCnt).Cells(1).Value = CDate(sBlgLst(gLstCnt).blogDate)
                                     DGVBlogData.Rows(gCnt).Cells(2).Value = sBlgLst(gLstCnt).blogTitle
                                     DGVBlogData.Rows(gCnt).Cells(3).Value = sBlgLst(gLstCnt).blogHonbun
                                     DGVBlogData.Rows(gCnt).Cells(4).Value = sBlgLst(gLstCnt).blogURL
@@ -481,7 +483,7 @@ Public Class frmBlogMain
                         End If
                     End If
                 Next
-                ' blogDate is a String field, so this sort orders the text, not a date value.
+                ' The date cells hold Date values, so this sort orders by date, not by text.
                 DGVBlogData.Sort(DGVBlogData.Columns(1), System.ComponentModel.ListSortDirection.Descending)
             Catch ex As Exception
                 MsgBox("エラーが発生しました。" + vbCrLf _
