@@ -1117,6 +1117,7 @@ RETURN_METHOD:
             Dim result As Object = blg.NewPost(blogID, userName, password, postContent, True)
             If String.IsNullOrEmpty(CType(result, String)) Then
                 MsgBox("送信に失敗しました。", vbExclamation + vbOKOnly, "送信失敗")
+                okFlg = False
             End If
         Catch ex As Exception
             MsgBox("エラーが発生しました。" + vbCrLf _
