@@ -175,7 +175,7 @@ Public Class FrmBlogSentaku
     Public Function GetIni(ByVal ApName As String, ByVal KeyName As String, ByVal Defaults As String, ByVal Filename As String) As String
         '初期設定読み込み
         Dim tmp As String, Temp As String, Cnt As Integer
-        Temp = Space(255) '255文字分のスペースを返す
+        Temp = Space(1024) '1024文字分のスペースを返す
         Cnt = GetPrivateProfileString(ApName, KeyName, Defaults, Temp, Len(Temp), Filename)
         tmp = Strings.Left(Temp, InStr(Temp, Chr(0)) - 1)
         GetIni = tmp

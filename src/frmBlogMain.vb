@@ -1375,9 +1375,9 @@ RETURN_METHOD:
         Dim Buffer As String
         Dim dummy As Integer
 
-        ' A 255-character buffer, so longer values come back cut short. A missing key returns
+        ' A 1024-character buffer, long enough for every blog in ChooseBlog. A missing key returns
         ' Defaults.
-        Buffer = Space(255)
+        Buffer = Space(1024)
         dummy = GetPrivateProfileString(ApName, KeyName, Defaults, _
              Buffer, Len(Buffer), Filename)
         ' The API ends the value with a NUL. Everything from the first NUL on is dropped.
