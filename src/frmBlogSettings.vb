@@ -309,6 +309,10 @@ Public Class frmBlogSettings
 
                 '入力値の先頭と末尾の空白を取り除く
                 txtSettingName.Text = Trim(txtSettingName.Text)
+                If txtSettingName.Text = "" Then
+                    MsgBox("設定名を入力してください。", MsgBoxStyle.Exclamation, "設定名未入力")
+                    Exit Sub
+                End If
 
                 If Not IsNothing(csScv) Then
                     Dim csMagazine As New XMLDatablg
