@@ -116,9 +116,8 @@ Public Class frmTemplate
         Dim zzz As Long = 0
         If xmlTemplates IsNot Nothing Then
             For count As Integer = 0 To xmlTemplates.Count - 1
-                ' Names that the dialog refuses are gathered only from "blog" entries, whatever
-                ' _ServiceName is.
-                If xmlTemplates(count).ServiceName = "blog" Then
+                ' Names that the dialog refuses are gathered from this form's service only.
+                If xmlTemplates(count).ServiceName = _ServiceName Then
                     ReDim Preserve banName(zzz)
                     banName(zzz) = xmlTemplates(count).SettingName
                     zzz += 1
@@ -251,7 +250,7 @@ Public Class frmTemplate
         Dim zzz As Long = 0
         If xmlTemplates IsNot Nothing Then
             For count As Integer = 0 To xmlTemplates.Count - 1
-                If xmlTemplates(count).ServiceName = "blog" Then
+                If xmlTemplates(count).ServiceName = _ServiceName Then
                     ReDim Preserve banName(zzz)
                     banName(zzz) = xmlTemplates(count).SettingName
                     zzz += 1
@@ -309,7 +308,7 @@ Public Class frmTemplate
         Dim zzz As Long = 0
         If xmlTemplates IsNot Nothing Then
             For count As Integer = 0 To xmlTemplates.Count - 1
-                If xmlTemplates(count).ServiceName = "blog" Then
+                If xmlTemplates(count).ServiceName = _ServiceName Then
                     ReDim Preserve banName(zzz)
                     banName(zzz) = xmlTemplates(count).SettingName
                     zzz += 1
@@ -474,7 +473,7 @@ Public Class frmTemplate
                     ' pieces are joined with LF and replace the selection.
                     Dim Tagarry As String() = Split(selectTag(0), vbCrLf)
                     Dim inSText As String = Tagarry(0) & vbLf
-                    Dim inSTag() As String = Split(txtHonbun.SelectedText, vbLf)
+                    Dim inSTag() As String = Split(txtHonbun.SelectedText.Replace(vbCrLf, vbLf), vbLf)
                     For Each inSt As String In inSTag
                         If Not String.IsNullOrEmpty(inSt) Then
                             inSText &= Tagarry(1).Replace("test", inSt) & vbLf
