@@ -267,7 +267,7 @@ Public Class frmBlogMain
     End Sub
 
     ''' <summary>初期表示</summary>    
-    Private Sub BlogTest_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmBlogMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         DirName = FilePathSet(DirName)
         ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         '// ToolTipの設定を行う
@@ -329,7 +329,7 @@ Public Class frmBlogMain
         ProctSet()
         HtmlTagSetting()
         ControlSet(True)
-        'DataGridView1  読み取り専用
+        'DGVBlogData  読み取り専用
         DGVBlogData.ReadOnly = True
         If cmbTemp.Visible = True Then
             cmbTemp.Text = GetIni("blog", "SettingTempName", "", DirName + Environment.MachineName + "-" + Environment.UserName + "sns.ini")
@@ -680,7 +680,7 @@ Public Class frmBlogMain
         Me.Close()
     End Sub
 
-    Private Sub DataGridView1_Paint(sender As Object, e As PaintEventArgs) Handles DGVBlogData.Paint
+    Private Sub DGVBlogData_Paint(sender As Object, e As PaintEventArgs) Handles DGVBlogData.Paint
         DGVBlogData.SelectionMode = DataGridViewSelectionMode.FullRowSelect
     End Sub
     ''' <summary>

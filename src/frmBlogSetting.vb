@@ -303,7 +303,7 @@ Public Class frmBlogSetting
 
     End Sub
 
-    Private Sub InkKiyaku_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkKiyaku.LinkClicked
+    Private Sub LnkKiyaku_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkKiyaku.LinkClicked
 
         If lstBlog.SelectedIndex >= 0 Then
 
