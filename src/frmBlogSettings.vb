@@ -92,23 +92,23 @@ Public Class frmBlogSettings
 
         If lstSettingName.SelectedIndex >= 0 Then
             ' Nothing from the reader is treated as an empty file: no fields are filled.
-            Dim csScv As XMLDatablg() = XMLData.XMLReader("")
+            Dim xmlBLG As XMLDatablg() = XMLData.XMLReader("")
 
             Try
-                If Not IsNothing(csScv) Then
-                    Dim csMagazine As New XMLDatablg
-                    For cnt As Integer = 0 To csScv.Length - 1
+                If Not IsNothing(xmlBLG) Then
+                    Dim selectData As New XMLDatablg
+                    For cnt As Integer = 0 To xmlBLG.Length - 1
 
-                        If csScv(cnt).SettingName = lstSettingName.SelectedItem Then
-                            csMagazine = csScv(cnt)
+                        If xmlBLG(cnt).SettingName = lstSettingName.SelectedItem Then
+                            selectData = xmlBLG(cnt)
                             Exit For
                         End If
 
                     Next
 
-                    If Not IsNothing(csMagazine) Then
-                        txtSettingName.Text = csMagazine.SettingName
-                        If csMagazine.Right Then
+                    If Not IsNothing(selectData) Then
+                        txtSettingName.Text = selectData.SettingName
+                        If selectData.Right Then
                             cmbRight.Text = "自分のみ"
                         Else
                             cmbRight.Text = "全員可"
@@ -125,7 +125,7 @@ Public Class frmBlogSettings
                             & ex.Message, MsgBoxStyle.Exclamation, "エラー")
                 Call CLogger.ErrLog(frmBlogMain.DirName, ex.StackTrace)
             Finally
-                If Not IsNothing(csScv) Then csScv = Nothing
+                If Not IsNothing(xmlBLG) Then xmlBLG = Nothing
             End Try
         End If
 
@@ -140,14 +140,14 @@ Public Class frmBlogSettings
     Private Sub BtnNew_Click(sender As Object, e As EventArgs) Handles btnNew.Click
 
         Dim inputText As String = String.Empty
-        Dim csScv As XMLDatablg() = XMLData.XMLReader("")
+        Dim xmlBLG As XMLDatablg() = XMLData.XMLReader("")
         Dim banArray As String() = {}
 
         Try
-            If Not IsNothing(csScv) Then
-                For cnt As Integer = 0 To csScv.Count - 1
+            If Not IsNothing(xmlBLG) Then
+                For cnt As Integer = 0 To xmlBLG.Count - 1
                     ReDim Preserve banArray(cnt)
-                    banArray(cnt) = csScv(cnt).SettingName
+                    banArray(cnt) = xmlBLG(cnt).SettingName
                 Next
             End If
 
@@ -182,14 +182,14 @@ Public Class frmBlogSettings
             End With
 
             '追加するデータを作成
-            If Not IsNothing(csScv) Then
+            If Not IsNothing(xmlBLG) Then
                 ' Grows the array by one slot. With Length 3, the upper bound becomes 3 and the
                 ' new profile goes at index 3.
-                ReDim Preserve csScv(csScv.Length)
+                ReDim Preserve xmlBLG(xmlBLG.Length)
             Else
-                ReDim csScv(0)
+                ReDim xmlBLG(0)
             End If
-            csScv(csScv.Length - 1) = New XMLDatablg With {
+            xmlBLG(xmlBLG.Length - 1) = New XMLDatablg With {
                 .CompName = System.Environment.MachineName,
                 .UserName = System.Environment.UserName,
                 .GUID = Guid.NewGuid,
@@ -200,15 +200,15 @@ Public Class frmBlogSettings
             ' Fills 7 blog slots of 5 entries each with empty strings. BlgPerData must have
             ' indexes 0–6, and each Id, UserName and Password array must have indexes 0–4.
             For bCnt = 0 To 6
-                csScv(csScv.Length - 1).BlgPerData(bCnt) = New PersonalData
+                xmlBLG(xmlBLG.Length - 1).BlgPerData(bCnt) = New PersonalData
                 For pCnt = 0 To 4
-                    csScv(csScv.Length - 1).BlgPerData(bCnt).Id(pCnt) = ""
-                    csScv(csScv.Length - 1).BlgPerData(bCnt).UserName(pCnt) = ""
-                    csScv(csScv.Length - 1).BlgPerData(bCnt).Password(pCnt) = ""
+                    xmlBLG(xmlBLG.Length - 1).BlgPerData(bCnt).Id(pCnt) = ""
+                    xmlBLG(xmlBLG.Length - 1).BlgPerData(bCnt).UserName(pCnt) = ""
+                    xmlBLG(xmlBLG.Length - 1).BlgPerData(bCnt).Password(pCnt) = ""
                 Next
             Next
 
-            If XMLData.XMLWriter(csScv) = True Then
+            If XMLData.XMLWriter(xmlBLG) = True Then
                 For cnt = 0 To lstSettingName.Items.Count - 1
                     If CStr(lstSettingName.Items.Item(cnt)) = inputText Then
                         lstSettingName.SelectedIndex = cnt
@@ -251,20 +251,20 @@ Public Class frmBlogSettings
         cmbRight.Items.Add("自分のみ")
         cmbRight.Items.Add("全員可")
 
-        Dim csScv As XMLDatablg() = XMLData.XMLReader("")
+        Dim xmlBLG As XMLDatablg() = XMLData.XMLReader("")
 
         Try
             ' Captured before Items.Clear, because clearing resets SelectedIndex to -1.
             Dim selectCnt = lstSettingName.SelectedIndex
 
             lstSettingName.Items.Clear()
-            If Not IsNothing(csScv) Then
-                For cnt As Integer = 0 To csScv.Length - 1
+            If Not IsNothing(xmlBLG) Then
+                For cnt As Integer = 0 To xmlBLG.Length - 1
                     ' A profile is listed if it is shared (Right False), or if it was created on
                     ' this machine by this user. Others' private profiles stay in the file but are
                     ' hidden here.
-                    If Not csScv(cnt).Right Or (csScv(cnt).CompName = System.Environment.MachineName And csScv(cnt).UserName = System.Environment.UserName) Then
-                        lstSettingName.Items.Add(csScv(cnt).SettingName)
+                    If Not xmlBLG(cnt).Right Or (xmlBLG(cnt).CompName = System.Environment.MachineName And xmlBLG(cnt).UserName = System.Environment.UserName) Then
+                        lstSettingName.Items.Add(xmlBLG(cnt).SettingName)
                     End If
                 Next
             End If
@@ -288,7 +288,7 @@ Public Class frmBlogSettings
                         & ex.Message, MsgBoxStyle.Exclamation, "エラー")
             Call CLogger.ErrLog(frmBlogMain.DirName, ex.StackTrace)
         Finally
-            If Not IsNothing(csScv) Then csScv = Nothing
+            If Not IsNothing(xmlBLG) Then xmlBLG = Nothing
         End Try
 
     End Sub
@@ -303,7 +303,7 @@ Public Class frmBlogSettings
 
         If lstSettingName.SelectedIndex >= 0 Then
 
-            Dim csScv As XMLDatablg() = XMLData.XMLReader("")
+            Dim xmlBLG As XMLDatablg() = XMLData.XMLReader("")
 
             Try
 
@@ -314,38 +314,38 @@ Public Class frmBlogSettings
                     Exit Sub
                 End If
 
-                If Not IsNothing(csScv) Then
-                    Dim csMagazine As New XMLDatablg
-                    For cnt As Integer = 0 To csScv.Length - 1
+                If Not IsNothing(xmlBLG) Then
+                    Dim selectData As New XMLDatablg
+                    For cnt As Integer = 0 To xmlBLG.Length - 1
 
                         ' Only a clash with another profile aborts. The profile's own current name
                         ' is excluded, so saving an unchanged name passes. Exit Sub still runs
                         ' Finally.
-                        If txtSettingName.Text = csScv(cnt).SettingName And lstSettingName.SelectedItem <> csScv(cnt).SettingName Then
+                        If txtSettingName.Text = xmlBLG(cnt).SettingName And lstSettingName.SelectedItem <> xmlBLG(cnt).SettingName Then
                             MsgBox("同じ設定名があります。別の設定名を設定してください。", MsgBoxStyle.Exclamation, "同じ設定名があります")
                             Exit Sub
                         End If
                     Next
 
-                    For cnt As Integer = 0 To csScv.Length - 1
-                        If csScv(cnt).SettingName = lstSettingName.SelectedItem Then
-                            csScv(cnt).SettingName = txtSettingName.Text
+                    For cnt As Integer = 0 To xmlBLG.Length - 1
+                        If xmlBLG(cnt).SettingName = lstSettingName.SelectedItem Then
+                            xmlBLG(cnt).SettingName = txtSettingName.Text
                             If cmbRight.Text = "自分のみ" Then
-                                csScv(cnt).Right = True
+                                xmlBLG(cnt).Right = True
                             Else
-                                csScv(cnt).Right = False
+                                xmlBLG(cnt).Right = False
                             End If
 
                             '選択されたデータが変更されたデータの場合
                             If Not IsNothing(choiceData) AndAlso CStr(lstSettingName.SelectedItem) = choiceData.SettingName Then
-                                choiceData = csScv(cnt)
+                                choiceData = xmlBLG(cnt)
                             End If
                             Exit For
                         End If
 
                     Next
 
-                    If XMLData.XMLWriter(csScv) = True Then
+                    If XMLData.XMLWriter(xmlBLG) = True Then
                         ' Runs only after a successful write.
                         Call CCommon.GetAccountNameList()
                         MsgBox("保存しました。", MsgBoxStyle.Information, "保存完了")
@@ -362,7 +362,7 @@ Public Class frmBlogSettings
                             & ex.Message, MsgBoxStyle.Exclamation, "エラー")
                 Call CLogger.ErrLog(frmBlogMain.DirName, ex.StackTrace)
             Finally
-                If Not IsNothing(csScv) Then csScv = Nothing
+                If Not IsNothing(xmlBLG) Then xmlBLG = Nothing
             End Try
         End If
 
@@ -385,27 +385,27 @@ Public Class frmBlogSettings
                 choiceData = Nothing
             End If
 
-            Dim csScv As XMLDatablg() = XMLData.XMLReader("")
+            Dim xmlBLG As XMLDatablg() = XMLData.XMLReader("")
             Try
 
-                If Not IsNothing(csScv) Then
+                If Not IsNothing(xmlBLG) Then
                     ' One slot shorter than the source. For example, 4 profiles give bounds 0–2.
                     ' After the match, cntDa is 1, so later entries shift down one place. This
                     ' requires the selected name to occur exactly once in the file.
-                    Dim csScvTmp(csScv.Length - 2) As XMLDatablg
+                    Dim xmlBLGTmp(xmlBLG.Length - 2) As XMLDatablg
                     Dim cntDa = 0
 
-                    For cnt As Integer = 0 To csScv.Length - 1
+                    For cnt As Integer = 0 To xmlBLG.Length - 1
 
-                        If csScv(cnt).SettingName = lstSettingName.SelectedItem Then
+                        If xmlBLG(cnt).SettingName = lstSettingName.SelectedItem Then
                             cntDa = 1
                         Else
-                            csScvTmp(cnt - cntDa) = csScv(cnt)
+                            xmlBLGTmp(cnt - cntDa) = xmlBLG(cnt)
                         End If
 
                     Next
 
-                    If XMLData.XMLWriter(csScvTmp) = True Then
+                    If XMLData.XMLWriter(xmlBLGTmp) = True Then
                         MsgBox("削除しました。", MsgBoxStyle.Information, "削除完了")
                     Else
                         MsgBox("削除できませんでした。", MsgBoxStyle.Exclamation, "削除失敗")
@@ -424,7 +424,7 @@ Public Class frmBlogSettings
                             & ex.Message, MsgBoxStyle.Exclamation, "エラー")
                 Call CLogger.ErrLog(frmBlogMain.DirName, ex.StackTrace)
             Finally
-                If Not IsNothing(csScv) Then csScv = Nothing
+                If Not IsNothing(xmlBLG) Then xmlBLG = Nothing
             End Try
 
         End If
@@ -440,16 +440,16 @@ Public Class frmBlogSettings
     Private Sub BtnSentaku_Click(sender As Object, e As EventArgs) Handles btnSentaku.Click
 
         If lstSettingName.SelectedIndex >= 0 Then
-            Dim csScv As XMLDatablg() = XMLData.XMLReader("")
+            Dim xmlBLG As XMLDatablg() = XMLData.XMLReader("")
 
             Try
-                If Not IsNothing(csScv) Then
-                    For cnt As Integer = 0 To csScv.Length - 1
+                If Not IsNothing(xmlBLG) Then
+                    For cnt As Integer = 0 To xmlBLG.Length - 1
 
-                        If csScv(cnt).SettingName = lstSettingName.SelectedItem Then
+                        If xmlBLG(cnt).SettingName = lstSettingName.SelectedItem Then
                             ' The record is taken from the file, not from the list, so the caller
                             ' gets every field.
-                            choiceData = csScv(cnt)
+                            choiceData = xmlBLG(cnt)
                             Exit For
                         End If
 
@@ -466,7 +466,7 @@ Public Class frmBlogSettings
                             & ex.Message, MsgBoxStyle.Exclamation, "エラー")
                 Call CLogger.ErrLog(frmBlogMain.DirName, ex.StackTrace)
             Finally
-                If Not IsNothing(csScv) Then csScv = Nothing
+                If Not IsNothing(xmlBLG) Then xmlBLG = Nothing
             End Try
 
         End If
@@ -527,33 +527,33 @@ Public Class frmBlogSettings
         If lstSettingName.SelectedIndex < 1 Then
             Return
         End If
-        Dim csScv As XMLDatablg() = XMLData.XMLReader("")
+        Dim xmlBLG As XMLDatablg() = XMLData.XMLReader("")
         ' The position the moved entry will occupy, restored after the reload.
         Dim name As Integer = lstSettingName.SelectedIndex - 1
         Dim uid, uid2 As Integer
 
         Try
-            If IsNothing(csScv) Then
+            If IsNothing(xmlBLG) Then
                 Return
             End If
 
             ' Looks up the file positions of the selected entry and the one above it. Hidden
             ' profiles may lie between them and stay in place. For example, with file [A, P, B]
             ' and list [A, B], moving B up swaps positions 0 and 2, giving [B, P, A].
-            For cnt As Integer = 0 To csScv.Length - 1
-                If csScv(cnt).SettingName = lstSettingName.SelectedItem Then
+            For cnt As Integer = 0 To xmlBLG.Length - 1
+                If xmlBLG(cnt).SettingName = lstSettingName.SelectedItem Then
                     uid = cnt
-                ElseIf csScv(cnt).SettingName = lstSettingName.Items.Item(lstSettingName.SelectedIndex - 1) Then
+                ElseIf xmlBLG(cnt).SettingName = lstSettingName.Items.Item(lstSettingName.SelectedIndex - 1) Then
                     uid2 = cnt
                 End If
             Next
-            Dim data As XMLDatablg = csScv(uid)
-            csScv(uid) = csScv(uid2)
-            csScv(uid2) = data
+            Dim data As XMLDatablg = xmlBLG(uid)
+            xmlBLG(uid) = xmlBLG(uid2)
+            xmlBLG(uid2) = data
             data = Nothing
 
             '書き込み
-            XMLData.XMLWriter(csScv)
+            XMLData.XMLWriter(xmlBLG)
 
         Catch ex As Exception
             MsgBox("エラーが発生しました。" & vbNewLine _
@@ -561,8 +561,8 @@ Public Class frmBlogSettings
 
             Call CLogger.ErrLog(frmBlogMain.DirName, ex.StackTrace)
         Finally
-            If Not IsNothing(csScv) Then
-                csScv = Nothing
+            If Not IsNothing(xmlBLG) Then
+                xmlBLG = Nothing
             End If
 
             ' Runs even after an error or an early return, so the list always mirrors the file.
@@ -579,31 +579,31 @@ Public Class frmBlogSettings
         End If
         ' The position the moved entry will occupy, restored after the reload.
         Dim name As Integer = lstSettingName.SelectedIndex + 1
-        Dim csScv As XMLDatablg() = XMLData.XMLReader("")
+        Dim xmlBLG As XMLDatablg() = XMLData.XMLReader("")
         Dim uid, uid2 As Integer
 
         Try
-            If IsNothing(csScv) Then
+            If IsNothing(xmlBLG) Then
                 Return
             End If
 
             ' Same lookup as BtnUp_Click, paired with the entry below.
-            For cnt As Integer = 0 To csScv.Length - 1
+            For cnt As Integer = 0 To xmlBLG.Length - 1
 
-                If csScv(cnt).SettingName = lstSettingName.SelectedItem Then
+                If xmlBLG(cnt).SettingName = lstSettingName.SelectedItem Then
                     uid = cnt
-                ElseIf csScv(cnt).SettingName = lstSettingName.Items.Item(lstSettingName.SelectedIndex + 1) Then
+                ElseIf xmlBLG(cnt).SettingName = lstSettingName.Items.Item(lstSettingName.SelectedIndex + 1) Then
                     uid2 = cnt
                 End If
             Next
 
-            Dim data As XMLDatablg = csScv(uid)
-            csScv(uid) = csScv(uid2)
-            csScv(uid2) = data
+            Dim data As XMLDatablg = xmlBLG(uid)
+            xmlBLG(uid) = xmlBLG(uid2)
+            xmlBLG(uid2) = data
             data = Nothing
 
             '書き込み
-            XMLData.XMLWriter(csScv)
+            XMLData.XMLWriter(xmlBLG)
 
         Catch ex As Exception
             MsgBox("エラーが発生しました。" & vbNewLine _
@@ -612,8 +612,8 @@ Public Class frmBlogSettings
             Call CLogger.ErrLog(frmBlogMain.DirName, ex.StackTrace)
 
         Finally
-            If Not IsNothing(csScv) Then
-                csScv = Nothing
+            If Not IsNothing(xmlBLG) Then
+                xmlBLG = Nothing
             End If
 
             ' Runs even after an error or an early return, so the list always mirrors the file.

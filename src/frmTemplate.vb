@@ -113,14 +113,14 @@ Public Class frmTemplate
         ' Starts as a zero-length array, not Nothing, so BanStrSet gets an empty list when no
         ' names match.
         Dim banName As String() = New String(-1) {}
-        Dim zzz As Long = 0
+        Dim banCount As Long = 0
         If xmlTemplates IsNot Nothing Then
             For count As Integer = 0 To xmlTemplates.Count - 1
                 ' Names that the dialog refuses are gathered from this form's service only.
                 If xmlTemplates(count).ServiceName = _ServiceName Then
-                    ReDim Preserve banName(zzz)
-                    banName(zzz) = xmlTemplates(count).SettingName
-                    zzz += 1
+                    ReDim Preserve banName(banCount)
+                    banName(banCount) = xmlTemplates(count).SettingName
+                    banCount += 1
 
                 End If
             Next
@@ -247,13 +247,13 @@ Public Class frmTemplate
         Dim SetteiName As String = String.Empty
         Dim xmlTemplates() As XMLTemplate = XMLData.TempReader("")
         Dim banName As String() = New String(-1) {}
-        Dim zzz As Long = 0
+        Dim banCount As Long = 0
         If xmlTemplates IsNot Nothing Then
             For count As Integer = 0 To xmlTemplates.Count - 1
                 If xmlTemplates(count).ServiceName = _ServiceName Then
-                    ReDim Preserve banName(zzz)
-                    banName(zzz) = xmlTemplates(count).SettingName
-                    zzz += 1
+                    ReDim Preserve banName(banCount)
+                    banName(banCount) = xmlTemplates(count).SettingName
+                    banCount += 1
                 End If
             Next
         End If
@@ -305,13 +305,13 @@ Public Class frmTemplate
         Dim henkoName As String = lstTemplateName.SelectedItem
         Dim xmlTemplates() As XMLTemplate = XMLData.TempReader("")
         Dim banName As String() = New String(-1) {}
-        Dim zzz As Long = 0
+        Dim banCount As Long = 0
         If xmlTemplates IsNot Nothing Then
             For count As Integer = 0 To xmlTemplates.Count - 1
                 If xmlTemplates(count).ServiceName = _ServiceName Then
-                    ReDim Preserve banName(zzz)
-                    banName(zzz) = xmlTemplates(count).SettingName
-                    zzz += 1
+                    ReDim Preserve banName(banCount)
+                    banName(banCount) = xmlTemplates(count).SettingName
+                    banCount += 1
                 End If
             Next
         End If
@@ -558,20 +558,20 @@ Public Class frmTemplate
         ' The top entry cannot move up.
         If lstTemplateName.SelectedIndex < 1 Then
         Else
-            Dim hontaSave As String = txtHonbun.Text
+            Dim honbunSave As String = txtHonbun.Text
             Dim xmlTemplates() As XMLTemplate = XMLData.TempReader("")
             Dim shift As Integer = 0
-            Dim Templatworkt As New XMLTemplate
-            Dim seltN As String = lstTemplateName.Items.Item(lstTemplateName.SelectedIndex)
+            Dim templateWork As New XMLTemplate
+            Dim selectName As String = lstTemplateName.Items.Item(lstTemplateName.SelectedIndex)
             Try
                 If xmlTemplates IsNot Nothing Then
                     For i As Integer = 0 To xmlTemplates.Length - 1
                         If xmlTemplates(i).ServiceName = _ServiceName And xmlTemplates(i).SettingName = CStr(lstTemplateName.Items.Item(lstTemplateName.SelectedIndex)) Then
                             '保存
                             xmlTemplates(shift) = xmlTemplates(i)
-                            xmlTemplates(i) = Templatworkt
+                            xmlTemplates(i) = templateWork
                         ElseIf xmlTemplates(i).ServiceName = _ServiceName And xmlTemplates(i).SettingName = CStr(lstTemplateName.Items.Item(lstTemplateName.SelectedIndex - 1)) Then
-                            Templatworkt = xmlTemplates(i)
+                            templateWork = xmlTemplates(i)
                             shift = i
                         End If
                     Next
@@ -588,12 +588,12 @@ Public Class frmTemplate
                 ' text is put back.
                 Call StartUp()
                 For ii As Integer = 0 To lstTemplateName.Items.Count - 1
-                    If seltN = lstTemplateName.Items.Item(ii) Then
+                    If selectName = lstTemplateName.Items.Item(ii) Then
                         lstTemplateName.SelectedIndex = ii
                         Exit For
                     End If
                 Next
-                txtHonbun.Text = hontaSave
+                txtHonbun.Text = honbunSave
             End Try
         End If
     End Sub
@@ -602,11 +602,11 @@ Public Class frmTemplate
         ' With no selection, or at the last entry, nothing can move down.
         If lstTemplateName.SelectedIndex < 0 Or lstTemplateName.SelectedIndex = lstTemplateName.Items.Count - 1 Then
         Else
-            Dim hontaSave As String = txtHonbun.Text
+            Dim honbunSave As String = txtHonbun.Text
             Dim xmlTemplates() As XMLTemplate = XMLData.TempReader("")
             Dim shift As Integer = 0
-            Dim Templatworkt As New XMLTemplate
-            Dim seltN As String = lstTemplateName.Items.Item(lstTemplateName.SelectedIndex)
+            Dim templateWork As New XMLTemplate
+            Dim selectName As String = lstTemplateName.Items.Item(lstTemplateName.SelectedIndex)
             Try
                 If xmlTemplates IsNot Nothing Then
                     For i As Integer = 0 To xmlTemplates.Length - 1
@@ -614,11 +614,11 @@ Public Class frmTemplate
                         ' its index. When the next entry is reached, the two are swapped.
                         If xmlTemplates(i).ServiceName = _ServiceName And xmlTemplates(i).SettingName = CStr(lstTemplateName.Items.Item(lstTemplateName.SelectedIndex)) Then
                             '保存
-                            Templatworkt = xmlTemplates(i)
+                            templateWork = xmlTemplates(i)
                             shift = i
                         ElseIf xmlTemplates(i).ServiceName = _ServiceName And xmlTemplates(i).SettingName = CStr(lstTemplateName.Items.Item(lstTemplateName.SelectedIndex + 1)) Then
                             xmlTemplates(shift) = xmlTemplates(i)
-                            xmlTemplates(i) = Templatworkt
+                            xmlTemplates(i) = templateWork
                         End If
                     Next
                     XMLData.TempWriter(xmlTemplates)
@@ -631,12 +631,12 @@ Public Class frmTemplate
                 End If
                 Call StartUp()
                 For ii As Integer = 0 To lstTemplateName.Items.Count - 1
-                    If seltN = lstTemplateName.Items.Item(ii) Then
+                    If selectName = lstTemplateName.Items.Item(ii) Then
                         lstTemplateName.SelectedIndex = ii
                         Exit For
                     End If
                 Next
-                txtHonbun.Text = hontaSave
+                txtHonbun.Text = honbunSave
             End Try
         End If
     End Sub
