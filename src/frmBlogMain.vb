@@ -71,7 +71,7 @@ Public Class frmBlogMain
             str = cmbTemp.SelectedItem
         End If
         cmbTemp.Items.Clear()
-        Dim template() As XMLTemplate = CType(TempReader(""), XMLTemplate())
+        Dim template() As XMLTemplate = TempReader("")
         Try
             If template Is Nothing Then Exit Sub
             If template.Length = 0 Or template Is Nothing Then Exit Sub
@@ -149,8 +149,8 @@ Public Class frmBlogMain
     End Sub
     ''' <summary>xmlファイルマージ</summary>    
     Private Sub MergeSettings(cPath As String, aPath As String, Optional ByVal DeleteFlg As Boolean = True)
-        Dim xmlBLG As XMLDatablg() = CType(XMLReader(cPath), XMLDatablg())
-        Dim newBLG As XMLDatablg() = CType(XMLReader(aPath), XMLDatablg())
+        Dim xmlBLG As XMLDatablg() = XMLReader(cPath)
+        Dim newBLG As XMLDatablg() = XMLReader(aPath)
         Dim spCnt As Integer
         Dim cnt As Integer
         Dim ninshoCheck As Boolean = True
@@ -210,8 +210,8 @@ Public Class frmBlogMain
     End Sub
     ''' <summary>xmlテンプレファイルマージ</summary>    
     Private Sub MergeTemplates(cPath As String, aPath As String, Optional ByVal DeleteFlg As Boolean = True)
-        Dim xmlTemp As XMLTemplate() = CType(TempReader(cPath), XMLTemplate())
-        Dim newTemp As XMLTemplate() = CType(TempReader(aPath), XMLTemplate())
+        Dim xmlTemp As XMLTemplate() = TempReader(cPath)
+        Dim newTemp As XMLTemplate() = TempReader(aPath)
         Dim spCnt As Integer
         Dim cnt As Integer
         Dim tempCheck As Boolean = True
@@ -585,7 +585,7 @@ Public Class frmBlogMain
         blg.Url = CStr(CProxt.ProxtReturn(BlogItems(blogName), blogID, ""))
 
         Try
-            Dim result As Object = blg.GetRecentPosts(blogID, userName, password, num)
+            blg.GetRecentPosts(blogID, userName, password, num)
             Return True
         Catch ex As XmlRpcFaultException
             MsgBox("認証できませんでした。", vbExclamation + vbOKOnly, "認証エラー")
@@ -649,7 +649,7 @@ Public Class frmBlogMain
             tSettings.ServiceName = "blog"
             result = tSettings.ShowDialog(Me)
 
-            Dim xmlBLG As XMLDatablg() = CType(XMLReader(""), XMLDatablg())
+            Dim xmlBLG As XMLDatablg() = XMLReader("")
             If Not xmlBLG Is Nothing Then
                 For Each bld As XMLDatablg In xmlBLG
                     If bld.SettingName = result Then
@@ -764,7 +764,7 @@ RETURN_METHOD:
 
         Try
             ' The appkey is sent empty and publish as True.
-            Dim result As Object = blg.DeletePost("", num, userName, password, True)
+            blg.DeletePost("", num, userName, password, True)
 
         Catch ex As Exception
             MsgBox("エラーが発生しました。" + vbCrLf _
@@ -1176,7 +1176,7 @@ RETURN_METHOD:
             Dim fs As New FileStream(fn, FileMode.Open, FileAccess.Read)
             ' VB array bounds are inclusive, so fs.Length - 1 gives exactly fs.Length bytes.
             Dim bs(fs.Length - 1) As Byte
-            Dim readLen As Long = fs.Read(bs, 0, CType(fs.Length, Integer))
+            fs.Read(bs, 0, CType(fs.Length, Integer))
             fs.Close()
             blogFile.bits = bs
             blogFile.name = Path.GetFileName(fn)
@@ -1223,7 +1223,7 @@ RETURN_METHOD:
             End If
         ElseIf File.Exists(Command()) Then
 
-            EachItems = CType(ClsDataCreate.StartUp(Command()), Collections.Specialized.NameValueCollection)
+            EachItems = ClsDataCreate.StartUp(Command())
 
             ' A data file whose name starts with "B_" uses B_SNS, and any other uses SNS. A file
             ' name shorter than two characters throws here.
@@ -1249,7 +1249,7 @@ RETURN_METHOD:
     ''' list through CreateHonbun. When no blog template matches the name, the body becomes empty.
     ''' </summary>
     Private Sub CmbTemp_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbTemp.SelectedIndexChanged
-        Dim templates As XMLTemplate() = CType(TempReader(""), XMLTemplate())
+        Dim templates As XMLTemplate() = TempReader("")
         If Not templates Is Nothing Then
             Dim snsCont As String = ""
             For Each td As XMLTemplate In templates
@@ -1373,12 +1373,11 @@ RETURN_METHOD:
     Public Shared Function GetIni(ApName As String, KeyName As String, Defaults As String, Filename As String) As String
 
         Dim Buffer As String
-        Dim dummy As Integer
 
         ' A 1024-character buffer, long enough for every blog in ChooseBlog. A missing key returns
         ' Defaults.
         Buffer = Space(1024)
-        dummy = GetPrivateProfileString(ApName, KeyName, Defaults, _
+        Call GetPrivateProfileString(ApName, KeyName, Defaults, _
              Buffer, Len(Buffer), Filename)
         ' The API ends the value with a NUL. Everything from the first NUL on is dropped.
         GetIni = Strings.Left(Buffer, InStr(Buffer, Chr(0)) - 1)

@@ -151,9 +151,7 @@ Public Class frmBlogSettings
                 Next
             End If
 
-            Dim frmEB As frmEditBox = frmEditBox
-
-            With frmEB
+            With frmEditBox
 
                 .LblTextSet = "設定名を入力してください。"
                 .TtlTextSet = "設定名入力"
@@ -315,7 +313,6 @@ Public Class frmBlogSettings
                 End If
 
                 If Not IsNothing(xmlBLG) Then
-                    Dim selectData As New XMLDatablg
                     For cnt As Integer = 0 To xmlBLG.Length - 1
 
                         ' Only a clash with another profile aborts. The profile's own current name

@@ -28,11 +28,10 @@ Public Class frmBrowser
     End Sub
     Public Function GetIni(ByVal ApName As String, ByVal KeyName As String, ByVal Defaults As String, ByVal Filename As String) As String
         '初期設定読み込み
-        Dim tmp As String, Temp As String, Cnt As Integer
+        Dim Temp As String
         Temp = Space(255) '255文字分のスペースを返す
-        Cnt = GetPrivateProfileString(ApName, KeyName, Defaults, Temp, Len(Temp), Filename)
-        tmp = Strings.Left(Temp, InStr(Temp, Chr(0)) - 1)
-        GetIni = tmp
+        GetPrivateProfileString(ApName, KeyName, Defaults, Temp, Len(Temp), Filename)
+        GetIni = Strings.Left(Temp, InStr(Temp, Chr(0)) - 1)
     End Function
     Public Sub PutIni(ByVal ApName As String, ByVal KeyName As String, ByVal Param As String, ByVal Filename As String)
         WritePrivateProfileString(ApName, KeyName, Param, Filename)
