@@ -469,14 +469,14 @@ Public Class frmBlogMain
                                     ' only because the grid was cleared at the top and is not
                                     ' sorted until the loop ends.
                                     DGVBlogData.Rows.Add()
-                                    DGVBlogData.Rows(gCnt).Cells(0).Value = sBlgLst(gLstCnt).blogName
-                                    DGVBlogData.Rows(gCnt).Cells(1).ValueType = GetType(Date)
-                                    DGVBlogData.Rows(gCnt).Cells(1).Style.Format = "G"
-                                    DGVBlogData.Rows(gCnt).Cells(1).Value = CDate(sBlgLst(gLstCnt).blogDate)
-                                    DGVBlogData.Rows(gCnt).Cells(2).Value = sBlgLst(gLstCnt).blogTitle
-                                    DGVBlogData.Rows(gCnt).Cells(3).Value = sBlgLst(gLstCnt).blogHonbun
-                                    DGVBlogData.Rows(gCnt).Cells(4).Value = sBlgLst(gLstCnt).blogURL
-                                    DGVBlogData.Rows(gCnt).Cells(5).Value = sBlgLst(gLstCnt).blogNum
+                                    DGVBlogData.Rows(gCnt).Cells(clmBlog.Index).Value = sBlgLst(gLstCnt).blogName
+                                    DGVBlogData.Rows(gCnt).Cells(clmDate.Index).ValueType = GetType(Date)
+                                    DGVBlogData.Rows(gCnt).Cells(clmDate.Index).Style.Format = "G"
+                                    DGVBlogData.Rows(gCnt).Cells(clmDate.Index).Value = CDate(sBlgLst(gLstCnt).blogDate)
+                                    DGVBlogData.Rows(gCnt).Cells(clmTitle.Index).Value = sBlgLst(gLstCnt).blogTitle
+                                    DGVBlogData.Rows(gCnt).Cells(clmHonbun.Index).Value = sBlgLst(gLstCnt).blogHonbun
+                                    DGVBlogData.Rows(gCnt).Cells(clmURL.Index).Value = sBlgLst(gLstCnt).blogURL
+                                    DGVBlogData.Rows(gCnt).Cells(clmPostId.Index).Value = sBlgLst(gLstCnt).blogNum
                                     gCnt = gCnt + 1
                                 End If
                             Next
@@ -484,7 +484,7 @@ Public Class frmBlogMain
                     End If
                 Next
                 ' The date cells hold Date values, so this sort orders by date, not by text.
-                DGVBlogData.Sort(DGVBlogData.Columns(1), System.ComponentModel.ListSortDirection.Descending)
+                DGVBlogData.Sort(clmDate, System.ComponentModel.ListSortDirection.Descending)
             Catch ex As Exception
                 MsgBox("エラーが発生しました。" + vbCrLf _
                            + ex.Message, vbExclamation + vbOKOnly, "エラー")
@@ -734,8 +734,8 @@ RETURN_METHOD:
                     waitDia.PerformStep()
                     waitCnt = waitCnt + 1
                     ' Uses the same account lookup as ListPreview, taken from the blog name in
-                    ' column 0. The post ID comes from the hidden column 5.
-                    BlogListDel(CStr(DGVBlogData.Item(0, dr.Index).Value), m_SettingName.BlgPerData(CInt(BlgIndexRe(CStr(DGVBlogData.Item(0, dr.Index).Value)))).Id(Integer.Parse(DGVBlogData.Item(0, dr.Index).Value.ToString.Substring(DGVBlogData.Item(0, dr.Index).Value.ToString.Length - 1) - 1)), m_SettingName.BlgPerData(CInt(BlgIndexRe(CStr(DGVBlogData.Item(0, dr.Index).Value)))).UserName(Integer.Parse(DGVBlogData.Item(0, dr.Index).Value.ToString.Substring(DGVBlogData.Item(0, dr.Index).Value.ToString.Length - 1) - 1)), m_SettingName.BlgPerData(CInt(BlgIndexRe(CStr(DGVBlogData.Item(0, dr.Index).Value)))).Password(Integer.Parse(DGVBlogData.Item(0, dr.Index).Value.ToString.Substring(DGVBlogData.Item(0, dr.Index).Value.ToString.Length - 1) - 1)), CStr(DGVBlogData.Item(5, dr.Index).Value))
+                    ' clmBlog. The post ID comes from the hidden clmPostId column.
+                    BlogListDel(CStr(DGVBlogData.Item(clmBlog.Index, dr.Index).Value), m_SettingName.BlgPerData(CInt(BlgIndexRe(CStr(DGVBlogData.Item(clmBlog.Index, dr.Index).Value)))).Id(Integer.Parse(DGVBlogData.Item(clmBlog.Index, dr.Index).Value.ToString.Substring(DGVBlogData.Item(clmBlog.Index, dr.Index).Value.ToString.Length - 1) - 1)), m_SettingName.BlgPerData(CInt(BlgIndexRe(CStr(DGVBlogData.Item(clmBlog.Index, dr.Index).Value)))).UserName(Integer.Parse(DGVBlogData.Item(clmBlog.Index, dr.Index).Value.ToString.Substring(DGVBlogData.Item(clmBlog.Index, dr.Index).Value.ToString.Length - 1) - 1)), m_SettingName.BlgPerData(CInt(BlgIndexRe(CStr(DGVBlogData.Item(clmBlog.Index, dr.Index).Value)))).Password(Integer.Parse(DGVBlogData.Item(clmBlog.Index, dr.Index).Value.ToString.Substring(DGVBlogData.Item(clmBlog.Index, dr.Index).Value.ToString.Length - 1) - 1)), CStr(DGVBlogData.Item(clmPostId.Index, dr.Index).Value))
 
                 Next
                 ' Shown after the loop even if some deletions failed. Each failure has already
@@ -1433,7 +1433,7 @@ RETURN_METHOD:
         End Try
     End Sub
     Private Sub DGVBlogData_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVBlogData.CellContentClick
-        If (e.ColumnIndex = 4) Then
+        If (e.ColumnIndex = clmURL.Index) Then
             Dim linkUri As Uri = Nothing
             ' Only absolute http or https links are opened. Other values in the URL column are
             ' ignored.
