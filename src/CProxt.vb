@@ -1,5 +1,5 @@
 Public Class CProxt
-    'ブログの主アドレスをぷらくさで置き換える
+    'ブログのエンドポイントの [domain] をブログIDで置き換える
     Public Shared Function ProxtReturn(blg As String, Optional bDomain As String = "", Optional bDir As String = "")
         blg = blg.Replace("[domain]", bDomain)
         Return blg
